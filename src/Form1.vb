@@ -32,6 +32,8 @@ Public Class Form1
 
         AddHandler btnConvert.Click, AddressOf BtnConvert_Click
 
+        AddHandler Button1.Click, AddressOf Button1_Click
+
     End Sub
 
     Private Sub TxtPdfPath_DragEnter(ByVal sender As Object, ByVal e As DragEventArgs)
@@ -232,7 +234,7 @@ Public Class Form1
         Try
             ' The document must stay open until the awaited task ends, because the task renders
             ' from it.
-            Using pdfDocument = PdfDocument.Load(pdfPath)
+            Using pdfDocument As PdfDocument = PdfDocument.Load(pdfPath)
 
                 ' Page numbers here are 1-based. This check runs before any file is written, and
                 ' Exit Sub still runs the Finally block.
