@@ -78,15 +78,7 @@ Public Class Form1Tests
 
             Assert.Equal({"正在转换: 25%", "正在转换: 50%", "正在转换: 75%", "正在转换: 100%", "转换完成！"}, shown)
             Assert.Equal(0, Control(Of ProgressBar)(form, "progressBar").Value)
-            Assert.Equal({"sample_page_0001.png", "sample_page_0002.png", "sample_page_0003.png", "sample_page_0004.png"},
-                         Directory.GetFiles(output).Select(Function(f) Path.GetFileName(f)).OrderBy(Function(f) f))
-            For page As Integer = 1 To 4
-                Dim png As String = Path.Combine(output, $"sample_page_{page:D4}.png")
-                Using image As New Bitmap(png)
-                    Assert.Equal(New Size(1275, 1650), image.Size)
-                End Using
-                Assert.Equal({page}, Squares(png, 150))
-            Next
+            Assert.Equal({"sample_page_0001.png", "sample_page_0002.png", "sample_page_0003.png", "sample_page_0004.png"}, Pages(output, 150))
         End Using
     End Sub
 
@@ -103,14 +95,7 @@ Public Class Form1Tests
 
             Assert.Equal({"转换完成！是否打开输出文件夹？"}, Convert(form))
 
-            Dim pngs As String() = Directory.GetFiles(output, "*.png").OrderBy(Function(f) f).ToArray()
-            Assert.Equal({"sample_page_0001.png", "sample_page_0002.png", "sample_page_0003.png"}, pngs.Select(Function(f) Path.GetFileName(f)))
-            For page As Integer = 1 To 3
-                Using image As New Bitmap(pngs(page - 1))
-                    Assert.Equal(New Size(612, 792), image.Size)
-                End Using
-                Assert.Equal({page}, Squares(pngs(page - 1), 72))
-            Next
+            Assert.Equal({"sample_page_0001.png", "sample_page_0002.png", "sample_page_0003.png"}, Pages(output, 72))
         End Using
     End Sub
 
@@ -124,7 +109,7 @@ Public Class Form1Tests
 
             Assert.Equal({"转换完成！是否打开输出文件夹？"}, Convert(form))
 
-            Assert.True(File.Exists(Path.Combine(Path.GetDirectoryName(pdf), "sample_page_0002.png")))
+            Assert.Equal({"sample_page_0002.png"}, Pages(Path.GetDirectoryName(pdf), 150))
         End Using
     End Sub
 

@@ -4,6 +4,13 @@
 
 Module Ui
 
+    ' Every sample folder lies below this one, which each run starts anew.
+    ReadOnly Root As String = Path.Combine(Path.GetTempPath(), "fastpdf2png-tests")
+
+    Sub New()
+        If Directory.Exists(Root) Then Directory.Delete(Root, True)
+    End Sub
+
     Function ShowForm1() As Form1
         ' Form1 awaits its conversion, so the test thread posts back to itself like a UI thread.
         SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
@@ -52,20 +59,26 @@ Module Ui
         Return texts
     End Function
 
-    ''' <summary>A new folder holding a copy of the sample PDF (4 pages; page N has a black square at x = 100N - 50 pt).</summary>
+    ''' <summary>A new folder holding a copy of the sample PDF (4 pages of 612×792 pt; page N has a black square at x = 100N - 50 pt).</summary>
     Function SamplePdf() As String
-        Dim folder As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+        Dim folder As String = Path.Combine(Root, Path.GetRandomFileName())
         Directory.CreateDirectory(folder)
         Dim pdf As String = Path.Combine(folder, "sample.pdf")
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data", "sample.pdf"), pdf)
         Return pdf
     End Function
 
-    ''' <summary>Which of the sample's four squares are black in a page image rendered at dpi.</summary>
-    Function Squares(png As String, dpi As Integer) As Integer()
-        Using image As New Bitmap(png)
-            Return Enumerable.Range(1, 4).Where(Function(n) image.GetPixel((100 * n - 10) * dpi \ 72, 652 * dpi \ 72).R < 128).ToArray()
-        End Using
+    ''' <summary>The PNG files in folder, once each is seen to be its own page of the sample at dpi.</summary>
+    Function Pages(folder As String, dpi As Integer) As String()
+        Dim pngs As String() = Directory.GetFiles(folder, "*.png").OrderBy(Function(f) f).ToArray()
+        For Each png As String In pngs
+            Dim page As Integer = Integer.Parse(png.Substring(png.Length - 8, 4))
+            Using image As New Bitmap(png)
+                Assert.Equal(New Size(612 * dpi \ 72, 792 * dpi \ 72), image.Size)
+                Assert.Equal({page}, Enumerable.Range(1, 4).Where(Function(n) image.GetPixel((100 * n - 10) * dpi \ 72, 652 * dpi \ 72).R < 128))
+            End Using
+        Next
+        Return pngs.Select(Function(f) Path.GetFileName(f)).ToArray()
     End Function
 
 End Module
