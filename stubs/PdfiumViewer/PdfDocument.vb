@@ -4,7 +4,6 @@
 
 <Flags>
 Public Enum PdfRenderFlags
-    None = 0
     ' The same bit as PDFium's FPDF_ANNOT, so it is handed on as it is.
     Annotations = &H1
     ' Not a PDFium flag: the image size always follows the DPI here.
