@@ -194,7 +194,7 @@ Public Class Form1
         Dim pdfPath As String = CType(Controls("txtPdfPath"), TextBox).Text
         Dim outputFolder As String = CType(Controls("txtOutputPath"), TextBox).Text
         ' The same DPI is used for both X and Y.
-        Dim resolution As Integer = Integer.Parse(CType(Controls("cmbResolution"), ComboBox).SelectedItem.ToString())
+        Dim resolution As Integer = Integer.Parse(CType(Controls("cmbResolution"), ComboBox).Text)
         Dim progressBar As ProgressBar = CType(Controls("progressBar"), ProgressBar)
         Dim lblProgress As Label = CType(Controls("lblProgress"), Label)
 
@@ -220,18 +220,19 @@ Public Class Form1
         Dim totalPagesToProcess As Integer
         Dim maxPageNumber As Integer
 
-        ' Empty text means every page. totalPagesToProcess = 0 selects the whole-document branch
-        ' below.
+        ' Empty text, or text that selects no page, means every page. totalPagesToProcess = 0
+        ' selects the whole-document branch below.
         If Not String.IsNullOrEmpty(TextBoxPageRange.Text) Then
             selectedPages = ParsePageRange(pageRange)
             totalPagesToProcess = selectedPages.Count
-            maxPageNumber = selectedPages.Max()
+            maxPageNumber = selectedPages.DefaultIfEmpty().Max()
         Else
             maxPageNumber = 0
             totalPagesToProcess = 0
         End If
 
         Try
+            btnConvert.Enabled = False
             ' The document must stay open until the awaited task ends, because the task renders
             ' from it.
             Using pdfDocument As PdfDocument = PdfDocument.Load(pdfPath)
@@ -309,9 +310,10 @@ Public Class Form1
             MessageBox.Show("转换失败: " & ex.Message)
         Finally
             ' Reached on success, failure and the page-count exit. The exits before Try never
-            ' changed the bar.
+            ' changed the bar or the button.
             progressBar.Value = 0
             lblProgress.Text = ""
+            btnConvert.Enabled = True
         End Try
     End Sub
 End Class

@@ -79,6 +79,12 @@ Public Class Form1Tests
             Assert.Equal({"正在转换: 25%", "正在转换: 50%", "正在转换: 75%", "正在转换: 100%", "转换完成！"}, shown)
             Assert.Equal(0, Control(Of ProgressBar)(form, "progressBar").Value)
             Assert.Equal({"sample_page_0001.png", "sample_page_0002.png", "sample_page_0003.png", "sample_page_0004.png"}, Pages(output, 150))
+
+            ' A range that selects no page means every page too, here at a DPI typed into the box.
+            Control(Of TextBox)(form, "TextBoxPageRange").Text = " 0,x"
+            Control(Of ComboBox)(form, "cmbResolution").Text = "100"
+            Assert.Equal({"转换完成！是否打开输出文件夹？"}, Convert(form))
+            Assert.Equal(4, Pages(output, 100).Length)
         End Using
     End Sub
 
