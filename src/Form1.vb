@@ -257,7 +257,7 @@ Public Class Form1
 
                     Await Task.Run(Sub()
                                        For i As Integer = 0 To pdfDocument.PageCount - 1
-                                           Dim renderFlags As PdfRenderFlags = CType(PdfRenderFlags.Annotations Or PdfRenderFlags.CorrectFromDpi, PdfRenderFlags)
+                                           Dim renderFlags As PdfRenderFlags = PdfRenderFlags.Annotations Or PdfRenderFlags.CorrectFromDpi
                                            Using image As Image = pdfDocument.Render(i, resolution, resolution, renderFlags)
                                                Dim fileName As String = Path.GetFileNameWithoutExtension(pdfPath)
                                                ' D4 pads the number to four digits, so page 7
@@ -282,7 +282,7 @@ Public Class Form1
                                            ' The range text is 1-based, but Render takes a
                                            ' zero-based index.
                                            Dim i As Integer = pageNumber - 1
-                                           Dim renderFlags As PdfRenderFlags = CType(PdfRenderFlags.Annotations Or PdfRenderFlags.CorrectFromDpi, PdfRenderFlags)
+                                           Dim renderFlags As PdfRenderFlags = PdfRenderFlags.Annotations Or PdfRenderFlags.CorrectFromDpi
                                            Using image As Image = pdfDocument.Render(i, resolution, resolution, renderFlags)
                                                Dim fileName As String = Path.GetFileNameWithoutExtension(pdfPath)
                                                ' Uses the real page number, so a range run and a
