@@ -1,4 +1,4 @@
-' One test a job of Form1, run as the program joins it (see ../shared/JOBS.md).
+' Tests of Form1: each does what a user does in the shown window and checks what the user would see.
 Public Class Form1Tests
 
     <Fact>
